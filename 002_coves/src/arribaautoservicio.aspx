@@ -1,0 +1,14 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeFile="arribaautoservicio.aspx.vb" Inherits="coves.arribaautoservicio" %>
+<HTML>
+	<HEAD>
+	</HEAD>
+	<body>
+		<form id="forma" method="post" runat="server">
+			<table width="100%">
+				<tr>
+					<td align="middle"><asp:Label id="LPosiciones" runat="server"></asp:Label></td>
+				</tr>
+			</table>
+		</form>
+	</body>
+</HTML>

@@ -1,0 +1,16 @@
+Option Strict On
+Option Explicit On
+
+
+Partial Public Class subir_vellaro1
+
+    '''<summary>
+    '''Control forma.
+    '''</summary>
+    '''<remarks>
+    '''Campo generado automáticamente.
+    '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
+    '''</remarks>
+    Protected WithEvents forma As System.Web.UI.HtmlControls.HtmlForm
+
+End Class
