@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeFile="arribaautoservicio.aspx.vb" Inherits="coves.arribaautoservicio" %>
+<%@ Page Language="vb" AutoEventWireup="false" Codebehind="arribaautoservicio.aspx.vb" Inherits="coves.arribaautoservicio" %>
 <HTML>
 	<HEAD>
 	</HEAD>

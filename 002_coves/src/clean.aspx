@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeFile="clean.aspx.vb" Inherits="coves.clean" %>
+<%@ Page Language="vb" AutoEventWireup="false" Codebehind="clean.aspx.vb" Inherits="coves.clean" %>
 <!DOCTYPE HTML PUBLIC "-//W3C//DTD HTML 4.0 Transitional//EN">
 <HTML>
 	<HEAD>

@@ -1,0 +1,35 @@
+Imports Microsoft.Data.Sqlite
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The running site (site.sh test starts it) and the stand-in SQL Server's SQLite file behind it.
+''' </summary>
+Public Module Sitio
+
+    Public ReadOnly Url As String = "http://127.0.0.1:" & If(Environment.GetEnvironmentVariable("PORT"), "8080") & "/coves/"
+
+    ''' <summary>A client that keeps the session cookie and does not follow redirects.</summary>
+    Public Function Cliente() As HttpClient
+        Return New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False}) With {.BaseAddress = New Uri(Url)}
+    End Function
+
+    Public Function Pagina(ByVal cliente As HttpClient, ByVal ruta As String) As String
+        Return cliente.GetStringAsync(ruta).Result
+    End Function
+
+    ''' <summary>Runs statements on the database the stand-in serves; the last one's first value.</summary>
+    Public Function Datos(ByVal ParamArray sentencias() As String) As String
+        Dim valor As Object = Nothing
+        Using cn As New SqliteConnection("Data Source=" & Environment.GetEnvironmentVariable("COVES_DB"))
+            cn.Open()
+            For Each s As String In sentencias
+                Using cmd As New SqliteCommand(s, cn)
+                    valor = cmd.ExecuteScalar()
+                End Using
+            Next
+        End Using
+        Return Convert.ToString(valor)
+    End Function
+
+End Module
