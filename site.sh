@@ -12,7 +12,7 @@ pids=""
 trap 'kill $pids 2>/dev/null || true' EXIT
 
 build() {
-  dotnet build -nologo -v q 002_coves/src/coves.vbproj -o "$out/bin"
+  dotnet build -nologo -v q 001_ASP/src/App.vbproj -o "$out/bin"
   dotnet build -nologo -v q stubs/sqlserver -o "$out/sqlserver"
   rm -rf "$site"; mkdir -p "$site/gasolinera/corteturno"
   cp -r 002_coves/src/. "$site/"; rm -rf "$site/bin" "$site/obj"

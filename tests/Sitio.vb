@@ -18,6 +18,11 @@ Public Module Sitio
         Return cliente.GetStringAsync(ruta).Result
     End Function
 
+    ''' <summary>A page's text, each tag turned into one space.</summary>
+    Public Function Texto(ByVal html As String) As String
+        Return Text.RegularExpressions.Regex.Replace(html, "\s*(<[^>]*>\s*)+", " ")
+    End Function
+
     ''' <summary>Runs statements on the database the stand-in serves; the last one's first value.</summary>
     Public Function Datos(ByVal ParamArray sentencias() As String) As String
         Dim valor As Object = Nothing
