@@ -14,10 +14,13 @@ trap 'kill $pids 2>/dev/null || true' EXIT
 build() {
   dotnet build -nologo -v q 001_ASP/src/App.vbproj -o "$out/bin"
   dotnet build -nologo -v q stubs/sqlserver -o "$out/sqlserver"
+  dotnet build -nologo -v q stubs/adodb -o "$out/adodb"
   rm -rf "$site"; mkdir -p "$site/gasolinera/corteturno"
   cp -r 002_coves/src/. "$site/"; rm -rf "$site/bin" "$site/obj"
   cp 003_gasolineracorteturno/src/* "$site/gasolinera/corteturno/"
   mkdir -p "$site/bin"; cp "$out"/bin/*.dll "$site/bin/"
+  # CreateObject finds the ADO stand-in in the site root.
+  cp "$out/adodb/ADODB.dll" "$site/"
   sed -i "s/127.0.0.1,14330/127.0.0.1,$SQL_PORT/" "$site/web.config"
 }
 
@@ -47,9 +50,11 @@ case "${1:-}" in
   start) build; database; site; echo "serving http://127.0.0.1:$PORT/coves/"; wait ;;
   test)
     build; rm -f "$COVES_DB"; site
-    # First the pages with no database behind them, then with the stand-in running.
+    # First the pages with no database behind them; then, on a new start (SqlClient's pool holds
+    # back new connections for a while after a failure), with the stand-in running.
     dotnet test tests --filter Category=SinBaseDatos
-    database
+    kill $pids; wait $pids || true; pids=""
+    database; site
     dotnet test tests --filter Category!=SinBaseDatos ;;
   *) echo "usage: bash site.sh build|start|test" >&2; exit 2 ;;
 esac

@@ -10,9 +10,9 @@
 			<%If IsNumeric(Session("Usuario_COVES")) Then
 					
 					Dim MyConn2, Rs, RS1, ConexionAsp, PumpNumberEnabler, sql, Dispensarios, BajaDispensarios, Tanques, FacElectronica
-							MyConn2 = Server.CreateObject("Adodb.Connection")
-		    			      Rs = Server.CreateObject("Adodb.Recordset")
-							 RS1 = Server.CreateObject("Adodb.recordset")
+							MyConn2 = CreateObject("Adodb.Connection")
+		    			      Rs = CreateObject("Adodb.Recordset")
+							 RS1 = CreateObject("Adodb.recordset")
 							MyConn2.ConnectionString = Application("ConexionAsp")
 							MyConn2.Open()
 						
