@@ -35,7 +35,7 @@ database() {
 site() {
   mkdir -p "$out/nginx"
   sed -e "s|@PORT@|$PORT|; s|@FASTCGI_PORT@|$FASTCGI_PORT|; s|@SITE@|$site|; s|@OUT@|$out/nginx|g" \
-    stubs/nginx.conf > "$out/nginx/nginx.conf"
+    nginx.conf > "$out/nginx/nginx.conf"
   PATH=$top/stubs:$PATH fastcgi-mono-server4 /applications=/coves:"$site"/ \
     /socket=tcp:127.0.0.1:"$FASTCGI_PORT" > "$out/fastcgi.log" 2>&1 &
   pids="$pids $!"

@@ -17,6 +17,16 @@ Public Class BaseDatosTests
     End Sub
 
     <Fact>
+    Public Sub TPosCargaMuestraElErrorDeSuConsulta()
+        Datos("ALTER TABLE TPosCarga RENAME TO TPosCargaAparte")
+        Try
+            Assert.Contains("<span id=""LPosiciones"">SQLite error", Pagina(Cliente(), "tposcarga.aspx"))
+        Finally
+            Datos("ALTER TABLE TPosCargaAparte RENAME TO TPosCarga")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CleanLiberaLasBombasDeSuEstacion()
         Datos("DELETE FROM TPosCarga",
               "INSERT INTO TPosCarga (NumPosCarga, NumEs, NumUsuario) VALUES (0,1,7), (1,1,7), (2,1,8), (1,2,7)")

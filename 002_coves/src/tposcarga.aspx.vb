@@ -98,7 +98,7 @@ Public Class tposcarga
         Catch
             Me.LPosiciones.Text = Err.Description
         Finally
-            dr.Close()
+            If Not dr Is Nothing Then dr.Close()
             objcn.Close()
         End Try
 
