@@ -47,7 +47,12 @@ Public Module Servidor
                         Case &H1
                             Dim inicio = BitConverter.ToInt32(datos, 0)
                             Ejecutar(cn, Encoding.Unicode.GetString(datos, inicio, datos.Length - inicio), New Dictionary(Of String, Object), r)
-                        Case &H3 : Rpc(cn, datos, r)
+                        Case &H3
+                            Try
+                                Rpc(cn, datos, r)
+                            Catch ex As NotSupportedException
+                                r.Error(ex.Message) : r.Done(2, 0)
+                            End Try
                         Case Else : r.Error("TDS message type " & tds.Tipo & " is not supported") : r.Done(2, 0)
                     End Select
                     tds.Enviar(r.Bytes())
@@ -65,9 +70,7 @@ Public Module Servidor
     Private Sub Rpc(ByVal cn As SqliteConnection, ByVal datos As Byte(), ByVal r As Respuesta)
         Dim lector As New BinaryReader(New MemoryStream(datos), Encoding.Unicode)
         lector.BaseStream.Position = BitConverter.ToInt32(datos, 0)
-        If lector.ReadUInt16() <> &HFFFF OrElse lector.ReadUInt16() <> 10 Then
-            r.Error("Only sp_executesql is supported") : r.Done(2, 0) : Return
-        End If
+        If lector.ReadUInt16() <> &HFFFF OrElse lector.ReadUInt16() <> 10 Then Throw New NotSupportedException("Only sp_executesql is supported")
         lector.ReadUInt16()
         Dim valores As New List(Of KeyValuePair(Of String, Object))
         While lector.BaseStream.Position < datos.Length
