@@ -119,29 +119,20 @@ Public Class Respuesta
     ''' FLOAT when they are numbers, NVARCHAR otherwise.
     ''' </summary>
     Public Sub Resultado(ByVal nombres As String(), ByVal filas As List(Of Object()))
-        Dim tipos(nombres.Length - 1) As Byte
+        Dim tipos(nombres.Length - 1) As Byte, largos(nombres.Length - 1) As Byte
         W.Write(CByte(&H81)) : W.Write(CUShort(nombres.Length))
         For c = 0 To nombres.Length - 1
-            Dim t As Byte = &H26
-            For Each f In filas
-                If f(c) Is Nothing Then
-                ElseIf Not (TypeOf f(c) Is Long OrElse TypeOf f(c) Is Integer OrElse TypeOf f(c) Is Double OrElse TypeOf f(c) Is Decimal) Then
-                    t = &HE7
-                ElseIf (TypeOf f(c) Is Double OrElse TypeOf f(c) Is Decimal) AndAlso t <> &HE7 Then
-                    t = &H6D
-                ElseIf TypeOf f(c) Is Long AndAlso t = &H26 AndAlso (CLng(f(c)) > Integer.MaxValue OrElse CLng(f(c)) < Integer.MinValue) Then
-                    t = &H7F
-                End If
-            Next
-            If filas.TrueForAll(Function(f) f(c) Is Nothing) Then t = &HE7
-            tipos(c) = t
-            W.Write(0) : W.Write(CUShort(1))
-            Select Case t
-                Case &HE7 : W.Write(t) : W.Write(CUShort(8000)) : W.Write(Intercalacion)
-                Case &H6D : W.Write(t) : W.Write(CByte(8))
-                Case &H7F : W.Write(CByte(&H26)) : W.Write(CByte(8))
-                Case Else : W.Write(t) : W.Write(CByte(4))
-            End Select
+            Dim valores = filas.ConvertAll(Function(f) f(c)).FindAll(Function(v) v IsNot Nothing)
+            If valores.Count = 0 OrElse Not valores.TrueForAll(Function(v) TypeOf v Is Long OrElse TypeOf v Is Integer OrElse TypeOf v Is Double OrElse TypeOf v Is Decimal) Then
+                tipos(c) = &HE7
+            ElseIf valores.Exists(Function(v) TypeOf v Is Double OrElse TypeOf v Is Decimal) Then
+                tipos(c) = &H6D : largos(c) = 8
+            Else
+                tipos(c) = &H26
+                largos(c) = If(valores.TrueForAll(Function(v) CLng(v) >= Integer.MinValue AndAlso CLng(v) <= Integer.MaxValue), 4, 8)
+            End If
+            W.Write(0) : W.Write(CUShort(1)) : W.Write(tipos(c))
+            If tipos(c) = &HE7 Then W.Write(CUShort(8000)) : W.Write(Intercalacion) Else W.Write(largos(c))
             BVarchar(nombres(c))
         Next
         For Each f In filas
@@ -156,9 +147,10 @@ Public Class Respuesta
                     Case &HE7
                         Dim b = Encoding.Unicode.GetBytes(If(TypeOf v Is Byte(), Encoding.UTF8.GetString(v), Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
                         W.Write(CUShort(b.Length)) : W.Write(b)
-                    Case &H6D : W.Write(CByte(8)) : W.Write(Convert.ToDouble(v))
-                    Case &H7F : W.Write(CByte(8)) : W.Write(Convert.ToInt64(v))
-                    Case Else : W.Write(CByte(4)) : W.Write(Convert.ToInt32(v))
+                    Case &H6D : W.Write(largos(c)) : W.Write(Convert.ToDouble(v))
+                    Case Else
+                        W.Write(largos(c))
+                        If largos(c) = 8 Then W.Write(Convert.ToInt64(v)) Else W.Write(Convert.ToInt32(v))
                 End Select
             Next
         Next
