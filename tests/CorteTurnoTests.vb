@@ -14,8 +14,12 @@ Public Class CorteTurnoTests
 
     ''' <summary>Posts validar.aspx's form, as the browser does, with a nickname and password.</summary>
     Private Shared Function Entrar(ByVal c As HttpClient, ByVal clave As String) As HttpResponseMessage
-        Dim campos As New Dictionary(Of String, String) From {{"CSobreNombre", "pepe"}, {"CClave", clave}}
-        For Each m As Match In Regex.Matches(Pagina(c, "validar.aspx"), "<input[^>]*name=""(\w+)""[^>]*value=""([^""]*)""")
+        Return Enviar(c, Pagina(c, "validar.aspx"), New Dictionary(Of String, String) From {{"CSobreNombre", "pepe"}, {"CClave", clave}})
+    End Function
+
+    ''' <summary>Posts a page's hidden fields and the given ones to the shift-cut page.</summary>
+    Private Shared Function Enviar(ByVal c As HttpClient, ByVal html As String, ByVal campos As Dictionary(Of String, String)) As HttpResponseMessage
+        For Each m As Match In Regex.Matches(html, "<input(?=[^>]*type=""hidden"")[^>]*name=""(\w+)""[^>]*value=""([^""]*)""")
             campos(m.Groups(1).Value) = m.Groups(2).Value
         Next
         Return c.PostAsync("gasolinera/corteturno/corte_turno1.aspx", New FormUrlEncodedContent(campos)).Result
@@ -33,7 +37,8 @@ Public Class CorteTurnoTests
 
     <Fact>
     Public Sub ElCorteDeTurnoMuestraAlUsuarioSusBombasYSuMenu()
-        Dim html = Entrar(Cliente(), "secreto").Content.ReadAsStringAsync().Result
+        Dim c = Cliente()
+        Dim html = Entrar(c, "secreto").Content.ReadAsStringAsync().Result
         Assert.Contains("<span id=""LUsuario"">pepe</span>", html)
         Assert.Matches("<option value=""1"">1</option>\s*<option value=""2"">2</option>\s*</select>", html)
         Assert.DoesNotContain("<option value=""3"">", html)
@@ -42,6 +47,10 @@ Public Class CorteTurnoTests
         Assert.Contains("text=Existencias;", html)
         Assert.Contains("text=Cortes de Turno;", html)
         Assert.DoesNotContain("text=Recepciones;", html)
+        ' Posting the page back keeps the user and lists each pump once.
+        html = Enviar(c, html, New Dictionary(Of String, String) From {{"BtnEsteMomento", "Aplicar corte en este Momento"}}).Content.ReadAsStringAsync().Result
+        Assert.Contains("<span id=""LUsuario"">pepe</span>", html)
+        Assert.Matches("<select name=""PosDisp""[^>]*>\s*<option value=""1"">1</option>\s*<option value=""2"">2</option>\s*</select>", html)
     End Sub
 
     <Fact>

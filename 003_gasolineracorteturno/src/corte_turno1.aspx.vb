@@ -42,7 +42,9 @@ Namespace coves
                 dr.Close()
                 cmd.Parameters.Clear()
 
-                If valido Then
+                ' PosDisp keeps its items in view state; the first request, posted from validar.aspx,
+                ' is already a postback, so the list is filled when it is still empty.
+                If valido And Me.PosDisp.Items.Count = 0 Then
                     strsql = "Select NumPosCarga From TPosCarga Where NumEs = @NumEs Order by NumPosCarga"
                     cmd.CommandText = strsql
                     cmd.Parameters.AddWithValue("@NumEs", Request("NumEs") & "")
