@@ -32,6 +32,11 @@ Public Class BaseDatosTests
               "INSERT INTO TPosCarga (NumPosCarga, NumEs, NumUsuario) VALUES (0,1,7), (1,1,7), (2,1,8), (1,2,7)")
         Assert.Contains("window.close();", Pagina(Cliente(), "clean.aspx?NumEs=1"))
         Assert.Equal("7,0,0,7", Datos("SELECT group_concat(NumUsuario) FROM (SELECT NumUsuario FROM TPosCarga ORDER BY NumEs, NumPosCarga)"))
+        Dim abiertas = ConexionesAbiertas()
+        For i = 1 To 10
+            Pagina(Cliente(), "clean.aspx?NumEs=1")
+        Next
+        Assert.InRange(ConexionesAbiertas(), 0, abiertas + 1)
     End Sub
 
     <Fact, Trait("Category", "SinBaseDatos")>

@@ -65,6 +65,11 @@ Public Class CorteTurnoTests
         Assert.Contains("<span id=""LPosiciones""><img></span>", Pagina(c, "arribaautoservicio.aspx"))
         Datos("UPDATE TPosCarga SET ModoOperacion = 1 WHERE NumEs = 5")
         Assert.Contains("<span id=""LPosiciones""></span>", Pagina(c, "arribaautoservicio.aspx"))
+        Dim abiertas = ConexionesAbiertas()
+        For i = 1 To 10
+            Pagina(c, "arribaautoservicio.aspx")
+        Next
+        Assert.InRange(ConexionesAbiertas(), 0, abiertas + 1)
     End Sub
 
 End Class

@@ -23,6 +23,16 @@ Public Module Sitio
         Return Text.RegularExpressions.Regex.Replace(html, "\s*(<[^>]*>\s*)+", " ")
     End Function
 
+    ''' <summary>
+    ''' The connections open to the stand-in SQL Server, from Linux's socket table. A page that
+    ''' closes its connection hands it back to SqlClient's pool, and the next request reuses it.
+    ''' </summary>
+    Public Function ConexionesAbiertas() As Integer
+        Dim puerto = ":" & Integer.Parse(If(Environment.GetEnvironmentVariable("SQL_PORT"), "14330")).ToString("X4")
+        Return IO.File.ReadAllLines("/proc/net/tcp").Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).
+            Count(Function(c) c(2).EndsWith(puerto) And c(3) = "01")
+    End Function
+
     ''' <summary>Runs statements on the database the stand-in serves; the last one's first value.</summary>
     Public Function Datos(ByVal ParamArray sentencias() As String) As String
         Dim valor As Object = Nothing

@@ -43,7 +43,10 @@ Partial Class arribaautoservicio
                 End If
             End While
         Catch
-
+            LPosiciones.Text = Err.Description
+        Finally
+            If Not r Is Nothing Then r.Close()
+            cn.Close()
         End Try
     End Sub
 

@@ -38,6 +38,9 @@ Partial Class clean
             Sql.ExecuteNonQuery()
 
         Catch
+            Response.Redirect(Application("PaginaError") + "?back=-1&err=-1&error=" + encripta.QuitarCambioDeLinea(Err.Description, ""))
+        Finally
+            cn.Close()
         End Try
     End Sub
 
