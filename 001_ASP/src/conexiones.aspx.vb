@@ -121,9 +121,7 @@ Public Class conexiones_aspx
     Private Sub __BuildControlDispensariosHeaderStyle(ByVal style As TableItemStyle)
         ' All four grid header styles use the same font, colours and alignment. Change them
         ' together to keep the grids matching.
-        Dim fontNames(0) As String
-        fontNames(0) = "Verdana"
-        style.Font.Names = fontNames
+        style.Font.Names = New String() {"Verdana"}
         style.Font.Bold = True
         style.Wrap = False
         style.HorizontalAlign = HorizontalAlign.Center
@@ -276,9 +274,7 @@ Public Class conexiones_aspx
         ' extra fields the data source has.
         grid.AutoGenerateColumns = False
         grid.Font.Size = FontUnit.XSmall
-        Dim fontNames(0) As String
-        fontNames(0) = "Verdana"
-        grid.Font.Names = fontNames
+        grid.Font.Names = New String() {"Verdana"}
         Me.__BuildControlDispensariosHeaderStyle(grid.HeaderStyle)
         Me.__BuildControlDispensariosColumns(grid.Columns)
         Me.__BuildControlDispensariosPagerStyle(grid.PagerStyle)
@@ -289,9 +285,7 @@ Public Class conexiones_aspx
 
     <DebuggerNonUserCode()> _
     Private Sub __BuildControlImpresorasHeaderStyle(ByVal style As TableItemStyle)
-        Dim fontNames(0) As String
-        fontNames(0) = "Verdana"
-        style.Font.Names = fontNames
+        style.Font.Names = New String() {"Verdana"}
         style.Font.Bold = True
         style.Wrap = False
         style.HorizontalAlign = HorizontalAlign.Center
@@ -424,9 +418,7 @@ Public Class conexiones_aspx
         grid.HorizontalAlign = HorizontalAlign.Center
         grid.AutoGenerateColumns = False
         grid.Font.Size = FontUnit.XSmall
-        Dim fontNames(0) As String
-        fontNames(0) = "Verdana"
-        grid.Font.Names = fontNames
+        grid.Font.Names = New String() {"Verdana"}
         Me.__BuildControlImpresorasHeaderStyle(grid.HeaderStyle)
         Me.__BuildControlImpresorasColumns(grid.Columns)
         Me.__BuildControlImpresorasPagerStyle(grid.PagerStyle)
@@ -437,9 +429,7 @@ Public Class conexiones_aspx
 
     <DebuggerNonUserCode()> _
     Private Sub __BuildControlVersionesHeaderStyle(ByVal style As TableItemStyle)
-        Dim fontNames(0) As String
-        fontNames(0) = "Verdana"
-        style.Font.Names = fontNames
+        style.Font.Names = New String() {"Verdana"}
         style.Font.Bold = True
         style.Wrap = False
         style.HorizontalAlign = HorizontalAlign.Center
@@ -461,9 +451,7 @@ Public Class conexiones_aspx
         Me.DatosVersiones = grid
         grid.ApplyStyleSheetSkin(Me)
         grid.ID = "DatosVersiones"
-        Dim fontNames(0) As String
-        fontNames(0) = "Verdana"
-        grid.Font.Names = fontNames
+        grid.Font.Names = New String() {"Verdana"}
         grid.Font.Size = FontUnit.XSmall
         grid.HorizontalAlign = HorizontalAlign.Center
         grid.Width = New Unit(100.0R, UnitType.Percentage)
@@ -477,9 +465,7 @@ Public Class conexiones_aspx
 
     <DebuggerNonUserCode()> _
     Private Sub __BuildControlFacturasHeaderStyle(ByVal style As TableItemStyle)
-        Dim fontNames(0) As String
-        fontNames(0) = "Verdana"
-        style.Font.Names = fontNames
+        style.Font.Names = New String() {"Verdana"}
         style.Font.Bold = True
         style.Wrap = False
         style.HorizontalAlign = HorizontalAlign.Center
@@ -621,9 +607,7 @@ Public Class conexiones_aspx
         Me.DatosFacturas = grid
         grid.ApplyStyleSheetSkin(Me)
         grid.ID = "DatosFacturas"
-        Dim fontNames(0) As String
-        fontNames(0) = "Verdana"
-        grid.Font.Names = fontNames
+        grid.Font.Names = New String() {"Verdana"}
         grid.Font.Size = FontUnit.XSmall
         grid.HorizontalAlign = HorizontalAlign.Center
         grid.Width = New Unit(100.0R, UnitType.Percentage)
@@ -653,43 +637,33 @@ Public Class conexiones_aspx
         ' The page is one table with three-column rows. Full-width cells use colSpan 3, and the
         ' dispenser and printer grids share a row with a spacer cell between them.
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbTab & vbTab & vbTab & "<table class=""TablaPrincipal"" align=""center"">" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "<tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td align=""middle"" colSpan=""2"">"))
-        Dim tituloLabel As Label = Me.__BuildControlTitulo()
-        parser.AddParsedSubObject(tituloLabel)
+        parser.AddParsedSubObject(Me.__BuildControlTitulo())
         ' This markup comes from the string resource rather than an inline literal. It depends on
         ' the resource pointer set in FrameworkInitialize, and on the resource matching this page.
         parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7399, 368, True))
-        Dim numEsLabel As Label = Me.__BuildControllblNumEs()
-        parser.AddParsedSubObject(numEsLabel)
+        parser.AddParsedSubObject(Me.__BuildControllblNumEs())
         ' A single space keeps the station number and the company name from running together.
         parser.AddParsedSubObject(New LiteralControl(" "))
-        Dim razonSocialLabel As Label = Me.__BuildControllblRazonSocial()
-        parser.AddParsedSubObject(razonSocialLabel)
+        parser.AddParsedSubObject(Me.__BuildControllblRazonSocial())
         parser.AddParsedSubObject(New LiteralControl("</td>" & vbCrLf & "                            </tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "</table>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "</tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "<tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td colSpan=""3"" height=""19"">"))
-        Dim proximoEnvioLabel As Label = Me.__BuildControlLProximoEnvio()
-        parser.AddParsedSubObject(proximoEnvioLabel)
+        parser.AddParsedSubObject(Me.__BuildControlLProximoEnvio())
         parser.AddParsedSubObject(New LiteralControl("</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "</tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "<tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td colspan=""3"" height=""19"">"))
-        Dim ultimaConexionLabel As Label = Me.__BuildControlLUltimaConexionVeeder()
-        parser.AddParsedSubObject(ultimaConexionLabel)
+        parser.AddParsedSubObject(Me.__BuildControlLUltimaConexionVeeder())
         parser.AddParsedSubObject(New LiteralControl("</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "</tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "<tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td colspan=""3"" height=""19"">"))
-        Dim miIpLabel As Label = Me.__BuildControlLMiIp()
-        parser.AddParsedSubObject(miIpLabel)
+        parser.AddParsedSubObject(Me.__BuildControlLMiIp())
         ' A rule separates the header labels from the device grids. The dispenser grid then goes
         ' in the left cell, top-aligned.
         parser.AddParsedSubObject(New LiteralControl("</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "</tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "<tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td colSpan=""3"">" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<hr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "</tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "<tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td vAlign=""top"" align=""middle"">" & vbCrLf & "                        "))
-        Dim dispensariosGrid As DataGrid = Me.__BuildControlDatosDispensarios()
-        parser.AddParsedSubObject(dispensariosGrid)
+        parser.AddParsedSubObject(Me.__BuildControlDatosDispensarios())
         ' The middle cell holds non-breaking spaces only, as a gap between the dispenser and
         ' printer grids.
         parser.AddParsedSubObject(New LiteralControl("</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td>&nbsp;&nbsp;&nbsp;</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td vAlign=""top"" align=""middle"">"))
-        Dim impresorasGrid As DataGrid = Me.__BuildControlDatosImpresoras()
-        parser.AddParsedSubObject(impresorasGrid)
+        parser.AddParsedSubObject(Me.__BuildControlDatosImpresoras())
         parser.AddParsedSubObject(New LiteralControl("</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "</tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "<tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td colSpan=""3"">" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<hr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "</tr>" & vbCrLf & "                <tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td colspan=""3"">" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab))
-        Dim versionesGrid As DataGrid = Me.__BuildControlDatosVersiones()
-        parser.AddParsedSubObject(versionesGrid)
+        parser.AddParsedSubObject(Me.__BuildControlDatosVersiones())
         ' An empty full-width row spaces the versions grid from the invoice grid.
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "</tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "<tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "    <td colspan=""3"">&nbsp;</td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "</tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "<tr>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "<td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab))
-        Dim facturasGrid As DataGrid = Me.__BuildControlDatosFacturas()
-        parser.AddParsedSubObject(facturasGrid)
+        parser.AddParsedSubObject(Me.__BuildControlDatosFacturas())
         ' The invoice grid takes the first cell of its row. The other two cells hold only a
         ' non-breaking space, which keeps the row at three cells like the rest of the table.
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbTab & vbTab & vbTab & vbTab & vbTab & "</td>" & vbCrLf & "                    <td>" & vbCrLf & "                        &nbsp;" & vbCrLf & "                    </td>" & vbCrLf & "                    <td>" & vbCrLf & "                        &nbsp;" & vbCrLf & "                    </td>" & vbCrLf & vbTab & vbTab & vbTab & vbTab & "</tr>" & vbTab & vbCrLf & vbTab & vbTab & vbTab & "</table>" & vbCrLf & vbTab & vbTab))
@@ -704,8 +678,7 @@ Public Class conexiones_aspx
         Dim parser As IParserAccessor = page
         ' The head holds the stylesheet link and the subm function the form's onsubmit depends on.
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "<HTML>" & vbCrLf & vbTab & "<HEAD>" & vbCrLf & vbTab & vbTab & "<title>Conexiones</title>" & vbCrLf & vbTab & vbTab & "<LINK href=""/coves/css/Estilo1.css"" rel=""stylesheet""></LINK>" & vbCrLf & vbTab & vbTab & "<script>" & vbCrLf & vbTab & vbTab & "function subm()" & vbCrLf & vbTab & vbTab & "{" & vbCrLf & vbCrLf & vbTab & vbTab & "}" & vbCrLf & vbTab & vbTab & "</script>" & vbCrLf & vbTab & "</HEAD>" & vbCrLf & vbTab & "<body>" & vbCrLf & vbTab & vbTab))
-        Dim form As HtmlForm = Me.__BuildControlforma()
-        parser.AddParsedSubObject(form)
+        parser.AddParsedSubObject(Me.__BuildControlforma())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbTab & "</body>" & vbCrLf & "</HTML>" & vbCrLf))
     End Sub
 
